@@ -201,11 +201,11 @@ Namespace ASP
             ' This trailing text leaves the Session value div open. The hidden session-code input
             ' is rendered next, inside it, and the next literal closes the div.
             ctrl.SetStaticString(3, vbCrLf & "                                ")
-            AddHandler ctrl.DataBinding, AddressOf __DataBind__control6
+            AddHandler ctrl.DataBinding, AddressOf __DataBinding__control6
             Return ctrl
         End Function
 
-        Public Sub __DataBind__control6(ByVal sender As Object, ByVal e As EventArgs)
+        Public Sub __DataBinding__control6(ByVal sender As Object, ByVal e As EventArgs)
             Dim container As RepeaterItem
             Dim target As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
             ' The cast fails unless this control sits in a repeater item template. These handlers
@@ -293,11 +293,11 @@ Namespace ASP
                 "                            </div>    " & vbCrLf &
                 "                        </div>                  " & vbCrLf &
                 "                    ")
-            AddHandler ctrl.DataBinding, AddressOf __DataBind__control8
+            AddHandler ctrl.DataBinding, AddressOf __DataBinding__control8
             Return ctrl
         End Function
 
-        Public Sub __DataBind__control8(ByVal sender As Object, ByVal e As EventArgs)
+        Public Sub __DataBinding__control8(ByVal sender As Object, ByVal e As EventArgs)
             Dim container As RepeaterItem
             Dim target As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
             container = CType(target.BindingContainer, RepeaterItem)
